@@ -195,6 +195,7 @@ Partial Class Evo_Launcher_Update
         Me.Controls.Add(Me.LabelProses)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.Name = "Evo_Launcher_Update"
+        Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Evo_Launcher_Update"
         CType(Me.TotalBar, System.ComponentModel.ISupportInitialize).EndInit()

@@ -40,7 +40,7 @@ Public Class Evo_Launcher_Update
         Timer1.Stop()
         Try
             AddHandler WC.DownloadProgressChanged, AddressOf ProgChanged
-            WC.DownloadFileAsync(New Uri("https://launcher-host.example/GameLauncher/Launcher/RohanLauncher_" + F_1.Text + ".exe"), "RohanLauncher.exe")
+            WC.DownloadFileAsync(New Uri("https://launcher-host.example/GameLauncher/Launcher/RohanLauncher_" + F_1.Text + ".exe"), "Gallalia-Launcher.exe")
         Catch R As Exception
             MessageBox.Show("error")
         End Try
@@ -96,7 +96,6 @@ Public Class Evo_Launcher_Update
     Private Sub Evo_Launcher_Update_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Icon = My.Resources.sw
         Me.FormBorderStyle = FormBorderStyle.None
-        Me.ShowInTaskbar = False
         WC = New WebClient
         Dim request = WebRequest.Create("https://launcher-host.example/GameLauncher/Version/Launcher")
         F_1.Text = New WebClient().DownloadString("https://launcher-host.example/GameLauncher/Version/Launcher")
@@ -113,7 +112,7 @@ Public Class Evo_Launcher_Update
     Private Sub Evo_Launcher_Update_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Dim frms As Object
 
-        For Each frms In My.Application.OpenForms
+        For Each frms In My.Application.OpenForms.Cast(Of Form).ToArray()
 
             frms.close()
         Next

@@ -287,17 +287,31 @@ Partial Class RohanOnline
         '
         'Repair
         '
-        Me.Repair.Location = New System.Drawing.Point(0, 0)
+        Me.Repair.BackColor = System.Drawing.Color.FromArgb(CType(CType(40, Byte), Integer), CType(CType(30, Byte), Integer), CType(CType(15, Byte), Integer))
+        Me.Repair.FlatAppearance.BorderColor = System.Drawing.Color.Gold
+        Me.Repair.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Repair.Font = New System.Drawing.Font("Segoe UI", 10.0!, System.Drawing.FontStyle.Bold)
+        Me.Repair.ForeColor = System.Drawing.Color.Gold
+        Me.Repair.Location = New System.Drawing.Point(1033, 517)
         Me.Repair.Name = "Repair"
-        Me.Repair.Size = New System.Drawing.Size(75, 23)
-        Me.Repair.TabIndex = 0
+        Me.Repair.Size = New System.Drawing.Size(105, 36)
+        Me.Repair.TabIndex = 7
+        Me.Repair.Text = "REPAIR"
+        Me.Repair.UseVisualStyleBackColor = False
         '
         'Config
         '
-        Me.Config.Location = New System.Drawing.Point(0, 0)
+        Me.Config.BackColor = System.Drawing.Color.FromArgb(CType(CType(40, Byte), Integer), CType(CType(30, Byte), Integer), CType(CType(15, Byte), Integer))
+        Me.Config.FlatAppearance.BorderColor = System.Drawing.Color.Gold
+        Me.Config.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Config.Font = New System.Drawing.Font("Segoe UI", 10.0!, System.Drawing.FontStyle.Bold)
+        Me.Config.ForeColor = System.Drawing.Color.Gold
+        Me.Config.Location = New System.Drawing.Point(1148, 517)
         Me.Config.Name = "Config"
-        Me.Config.Size = New System.Drawing.Size(75, 23)
-        Me.Config.TabIndex = 0
+        Me.Config.Size = New System.Drawing.Size(105, 36)
+        Me.Config.TabIndex = 8
+        Me.Config.Text = "SETTINGS"
+        Me.Config.UseVisualStyleBackColor = False
         '
         'Button3
         '
@@ -371,6 +385,8 @@ Partial Class RohanOnline
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.Black
         Me.ClientSize = New System.Drawing.Size(1280, 720)
+        Me.Controls.Add(Me.Config)
+        Me.Controls.Add(Me.Repair)
         Me.Controls.Add(Me.UpdateButton)
         Me.Controls.Add(Me.PlayNowButton)
         Me.Controls.Add(Me.BottomPanel)

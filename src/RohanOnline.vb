@@ -78,19 +78,19 @@ Public Class RohanOnline
     Private Sub PictureBox3_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         drag = False
     End Sub
-    Private Sub Label5_MouseDown(sender As Object, e As MouseEventArgs) Handles Label5.MouseDown
+    Private Sub Label5_MouseDown(sender As Object, e As MouseEventArgs) Handles Label5.MouseDown, BackgroundPicture.MouseDown, HeaderPanel.MouseDown
         drag = True
         mousex = Windows.Forms.Cursor.Position.X - Me.Left
         mousey = Windows.Forms.Cursor.Position.Y - Me.Top
     End Sub
 
-    Private Sub Label5_MouseMove(sender As Object, e As MouseEventArgs) Handles Label5.MouseMove
+    Private Sub Label5_MouseMove(sender As Object, e As MouseEventArgs) Handles Label5.MouseMove, BackgroundPicture.MouseMove, HeaderPanel.MouseMove
         If drag Then
             Me.Top = Windows.Forms.Cursor.Position.Y - mousey
             Me.Left = Windows.Forms.Cursor.Position.X - mousex
         End If
     End Sub
-    Private Sub Label5_MouseUp(sender As Object, e As MouseEventArgs) Handles Label5.MouseUp
+    Private Sub Label5_MouseUp(sender As Object, e As MouseEventArgs) Handles Label5.MouseUp, BackgroundPicture.MouseUp, HeaderPanel.MouseUp
         drag = False
     End Sub
     Private Icons1 As Icon = My.Resources.sw
@@ -336,7 +336,7 @@ Public Class RohanOnline
         myForm.Refresh()
         str = File.ReadAllText("GallaliaUPDATE.ini")
         MsgBox("Success :)", vbInformation)
-        My.Computer.FileSystem.WriteAllText("GallaliaUPDATE.ini", F_R3.Text, False)
+        EscreverArquivo(Application.StartupPath & "\GallaliaUPDATE.ini", "GallaliaUPDATE", "version_launcher", F_R3.Text.Trim())
         FILE2_Call()
     End Sub
     Sub Trial_Call()
@@ -350,6 +350,14 @@ Public Class RohanOnline
         End Try
     End Sub
     Sub FILE2_Call()
+        Try
+            Dim response As WebClient = New WebClient
+            If response.DownloadString("https://launcher-host.example/GameLauncher/Version/Launcher").Trim() <> Reflection.Assembly.GetExecutingAssembly().GetName().Version.ToString() Then
+                Evo_Launcher_Update.Show()
+            End If
+        Catch ex As Exception
+            teste("Error loading launcher version: " & ex.Message)
+        End Try
     End Sub
     Sub FILE3_Call()
     End Sub
@@ -445,7 +453,7 @@ Public Class RohanOnline
         CopyDirectory(sourcePath, destinationPath)
     End Sub
 
-    Public Sub CopyFile789()
+    Public Sub CopyFile789() Handles LOAD_FILE_1.DownloadFileCompleted
 
         Dim sourcePath As String = PTH_Server16
         Dim destPath As String = ""
@@ -670,7 +678,6 @@ Public Class RohanOnline
     End Sub
 
     Private Sub RHLauncher_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
-        Application.Exit()
     End Sub
 
     Private Sub CheckForUpdates()
