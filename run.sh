@@ -12,8 +12,7 @@ mkdir -p "$work"
 build() {
   gcc -shared -fPIC -O2 -Wall -o "$work/libprofile.so" "$here/stubs/kernel32/profile.c"
   for project in "$@"; do
-    dotnet build -c Release -nologo -v q "$here/$project" | grep -E 'error|rror\(s\)' || true
-    [ "${PIPESTATUS[0]}" -eq 0 ] || exit 1
+    dotnet build -c Release -nologo -v q "$here/$project" > "$work/build.log" || { cat "$work/build.log"; exit 1; }
   done
 }
 display() {
@@ -34,7 +33,7 @@ case "${1:-}" in
     display
     out="$here/tests/bin/Release/net48"
     cp "$here"/stubs/client/bin/Release/net48/Recorder.exe "$out/"
-    cp ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/* "$out/"
+    cp "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net472/* "$out/"
     cd "$out"
     RHLAUNCHER_WWW="$work/test-www" launcher xunit.console.exe RHLauncher.Tests.dll -parallel none -noshadow -noappdomain
     ;;
