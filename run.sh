@@ -33,7 +33,7 @@ case "${1:-}" in
     display
     out="$here/tests/bin/Release/net48"
     cp "$here"/stubs/client/bin/Release/net48/Recorder.exe "$out/"
-    cp "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net472/* "$out/"
+    cp "${NUGET_PACKAGES:-${HOME:-/root}/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net472/* "$out/"
     cd "$out"
     RHLAUNCHER_WWW="$work/test-www" launcher xunit.console.exe RHLauncher.Tests.dll -parallel none -noshadow -noappdomain
     ;;
