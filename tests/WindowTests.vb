@@ -2,11 +2,6 @@ Public Class WindowTests
     Implements IDisposable
     Private ReadOnly Launcher As New Launch
 
-    Private Shared Function Started(name As String) As String
-        Launch.WaitFor(Function() Launch.Read(name & ".started") <> "")
-        Return Launch.Read(name & ".started").Trim()
-    End Function
-
     <Theory>
     <InlineData("127.0.0.1", "http://127.0.0.1:8080/")>
     <InlineData("busy", "http://203.0.113.17:8080/")>
@@ -15,7 +10,8 @@ Public Class WindowTests
         File.Copy(Path.Combine(Launch.Game, "Recorder.exe"), Path.Combine(Launch.Game, "Gallalia-Client.exe"))
         Dim form = Launcher.Open("2")
         form.PlayNowButton.PerformClick()
-        Assert.Equal(gateway, Started("Gallalia-Client.exe"))
+        Assert.True(Launch.WaitFor(Function() Launch.Read("Gallalia-Client.exe.started") <> ""))
+        Assert.Equal(gateway, Launch.Read("Gallalia-Client.exe.started").Trim())
         Assert.True(form.IsDisposed)
     End Sub
 

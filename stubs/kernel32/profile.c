@@ -94,19 +94,13 @@ int GetPrivateProfileString(const char *app, const char *key, const char *def,
                             char *ret, int size, const char *file)
 {
     char *text = read_all(file);
-    const char *section_end, *s = def ? def : "", *e = s + strlen(s);
+    const char *section_end, *s, *e;
     size_t n;
     if (!find(text, app, key, &section_end, &s, &e)) {
-        s = def ? def : "", e = s + strlen(s);
+        s = def, e = def + strlen(def);
         trim(&s, &e);
-    } else if (e - s >= 2 && (*s == '"' || *s == '\'') && e[-1] == *s) {
-        s++, e--;
     }
     n = (size_t)(e - s);
-    if (size <= 0) {
-        free(text);
-        return 0;
-    }
     if (n > (size_t)size - 1)
         n = (size_t)size - 1;
     memcpy(ret, s, n);
