@@ -33,7 +33,13 @@ Public Class Evo_Launcher_Update
     End Sub
 
     Private Sub DownloadCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs) Handles WC.DownloadFileCompleted
-
+        If e.Error IsNot Nothing Then
+            File.Delete("Gallalia-Launcher.exe")
+            GetHiden()
+            My.Computer.FileSystem.RenameFile("Gallalia-Launcher.exe1", "Gallalia-Launcher.exe")
+            MessageBox.Show("Launcher update failed: " & e.Error.Message)
+            Me.Close()
+        End If
     End Sub
 
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
@@ -42,7 +48,7 @@ Public Class Evo_Launcher_Update
             AddHandler WC.DownloadProgressChanged, AddressOf ProgChanged
             WC.DownloadFileAsync(New Uri("https://launcher-host.example/GameLauncher/Launcher/RohanLauncher_" + F_1.Text + ".exe"), "Gallalia-Launcher.exe")
         Catch R As Exception
-            MessageBox.Show("error")
+            DownloadCompleted(WC, New System.ComponentModel.AsyncCompletedEventArgs(R, False, Nothing))
         End Try
     End Sub
 
@@ -85,7 +91,7 @@ Public Class Evo_Launcher_Update
 
         Dim frms As Object
 
-        For Each frms In My.Application.OpenForms
+        For Each frms In My.Application.OpenForms.Cast(Of Form).ToArray()
 
             frms.close()
             Process.Start("Gallalia-Launcher.exe")
@@ -98,7 +104,13 @@ Public Class Evo_Launcher_Update
         Me.FormBorderStyle = FormBorderStyle.None
         WC = New WebClient
         Dim request = WebRequest.Create("https://launcher-host.example/GameLauncher/Version/Launcher")
-        F_1.Text = New WebClient().DownloadString("https://launcher-host.example/GameLauncher/Version/Launcher")
+        Try
+            F_1.Text = New WebClient().DownloadString("https://launcher-host.example/GameLauncher/Version/Launcher").Trim()
+        Catch ex As Exception
+            MessageBox.Show("Launcher update failed: " & ex.Message)
+            Me.Close()
+            Return
+        End Try
 
         Timer1.Start()
         Me.Icon = Icons1
@@ -112,7 +124,7 @@ Public Class Evo_Launcher_Update
     Private Sub Evo_Launcher_Update_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Dim frms As Object
 
-        For Each frms In My.Application.OpenForms.Cast(Of Form).ToArray()
+        For Each frms In My.Application.OpenForms.Cast(Of Form).Where(Function(f) f IsNot Me).ToArray()
 
             frms.close()
         Next

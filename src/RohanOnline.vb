@@ -114,7 +114,7 @@ Public Class RohanOnline
         If System.IO.File.Exists(currentVersionPath) Then
         Else
             MsgBox("File GallaliaUPDATE.ini is not file", vbCritical)
-            For Each f In My.Application.OpenForms
+            For Each f In My.Application.OpenForms.Cast(Of Form).ToArray()
                 f.Close()
             Next
         End If
@@ -419,6 +419,8 @@ Public Class RohanOnline
 
             End Using
         Catch e As Exception
+            MessageBox.Show(e.ToString)
+            Return
         End Try
         My.Computer.FileSystem.DeleteDirectory(DeleteStorage, FileIO.DeleteDirectoryOption.DeleteAllContents)
         Done()
@@ -467,6 +469,9 @@ Public Class RohanOnline
 
             End Using
         Catch e As Exception
+            MessageBox.Show(e.ToString)
+            My.Computer.FileSystem.DeleteDirectory(DeleteStorage1, FileIO.DeleteDirectoryOption.DeleteAllContents)
+            Return
         End Try
 
         My.Computer.FileSystem.DeleteDirectory(DeleteStorage1, FileIO.DeleteDirectoryOption.DeleteAllContents)
@@ -475,6 +480,7 @@ Public Class RohanOnline
 
     Private Sub Timer5_Tick(sender As Object, e As EventArgs) Handles Timer5.Tick
         Timer5.Stop()
+        RemoveHandler WC7.DownloadProgressChanged, AddressOf ProgChanged
         AddHandler WC7.DownloadProgressChanged, AddressOf ProgChanged
 
         CurrentFileLabel.Visible = True
