@@ -91,7 +91,7 @@ Public Class Evo_Launcher_Update
 
         Dim frms As Object
 
-        For Each frms In My.Application.OpenForms.Cast(Of Form).ToArray()
+        For Each frms In My.Application.OpenForms
 
             frms.close()
             Process.Start("Gallalia-Launcher.exe")
