@@ -2,15 +2,15 @@ Imports System.IO
 Imports System.Net
 
 Public Class Evo_Launcher_Update
-    Dim int As Integer = 10
-    Dim int2 As Integer = 3
-    Private WithEvents WC As New WebClient
+    Dim countdown As Integer = 10
+    Dim delay As Integer = 3
+    Private WithEvents LauncherDownload As New WebClient
     Private WithEvents WC2 As New WebClient
     Private WithEvents WC6 As New WebClient
     Private WithEvents WC7 As New WebClient
     Private WithEvents WC4 As New WebClient
-    Private PTH_Server4 As String = "http://update-host.example/yume/GallaliaUPDATE.ini"
-    Private PTH_Server8 As String = "GallaliaUPDATE.ini"
+    Private UpdateIniUrl As String = "http://update-host.example/yume/GallaliaUPDATE.ini"
+    Private UpdateIniPath As String = "GallaliaUPDATE.ini"
 
     Private Sub Label5_MouseDown(sender As Object, e As MouseEventArgs) Handles Label5.MouseDown
         drag = True
@@ -32,10 +32,10 @@ Public Class Evo_Launcher_Update
         drag = False
     End Sub
 
-    Private Sub DownloadCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs) Handles WC.DownloadFileCompleted
+    Private Sub DownloadCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs) Handles LauncherDownload.DownloadFileCompleted
         If e.Error IsNot Nothing Then
             File.Delete("Gallalia-Launcher.exe")
-            GetHiden()
+            ToggleHidden()
             My.Computer.FileSystem.RenameFile("Gallalia-Launcher.exe1", "Gallalia-Launcher.exe")
             MessageBox.Show("Launcher update failed: " & e.Error.Message)
             Me.Close()
@@ -45,10 +45,10 @@ Public Class Evo_Launcher_Update
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         Timer1.Stop()
         Try
-            AddHandler WC.DownloadProgressChanged, AddressOf ProgChanged
-            WC.DownloadFileAsync(New Uri("https://launcher-host.example/GameLauncher/Launcher/RohanLauncher_" + F_1.Text + ".exe"), "Gallalia-Launcher.exe")
+            AddHandler LauncherDownload.DownloadProgressChanged, AddressOf ProgChanged
+            LauncherDownload.DownloadFileAsync(New Uri("https://launcher-host.example/GameLauncher/Launcher/RohanLauncher_" + F_1.Text + ".exe"), "Gallalia-Launcher.exe")
         Catch R As Exception
-            DownloadCompleted(WC, New System.ComponentModel.AsyncCompletedEventArgs(R, False, Nothing))
+            DownloadCompleted(LauncherDownload, New System.ComponentModel.AsyncCompletedEventArgs(R, False, Nothing))
         End Try
     End Sub
 
@@ -73,14 +73,14 @@ Public Class Evo_Launcher_Update
     End Sub
 
     Private Sub Timer3_Tick(sender As Object, e As EventArgs) Handles Timer3.Tick
-        If int = 0 Then
+        If countdown = 0 Then
             Timer3.Stop()
             Process.Start("Gallalia-Launcher.exe")
             Me.Close()
 
         Else
-            int = int - 1
-            Label2.Text = int
+            countdown = countdown - 1
+            Label2.Text = countdown
             System.Threading.Thread.Sleep(1000)
         End If
 
@@ -102,8 +102,7 @@ Public Class Evo_Launcher_Update
     Private Sub Evo_Launcher_Update_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Icon = My.Resources.sw
         Me.FormBorderStyle = FormBorderStyle.None
-        WC = New WebClient
-        Dim request = WebRequest.Create("https://launcher-host.example/GameLauncher/Version/Launcher")
+        LauncherDownload = New WebClient
         Try
             F_1.Text = New WebClient().DownloadString("https://launcher-host.example/GameLauncher/Version/Launcher").Trim()
         Catch ex As Exception
@@ -118,7 +117,7 @@ Public Class Evo_Launcher_Update
         My.Computer.FileSystem.RenameFile("Gallalia-Launcher.exe", "Gallalia-Launcher.exe1")
 
 
-        GetHiden()
+        ToggleHidden()
         TotalBar.Width = 0
     End Sub
     Private Sub Evo_Launcher_Update_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
@@ -132,10 +131,10 @@ Public Class Evo_Launcher_Update
     End Sub
 
     Public Shared Function RemoveAttribute(ByVal attributes As FileAttributes, attributesToRemove As FileAttributes) As System.IO.FileAttributes
-        Return CType(attributes And Not attributesToRemove, FileAttributes)
+        Return attributes And Not attributesToRemove
     End Function
 
-    Private Sub GetHiden()
+    Private Sub ToggleHidden()
         ' Set the file name.
         Dim fileName As String = "Gallalia-Launcher.exe1"
 
@@ -163,7 +162,7 @@ Public Class Evo_Launcher_Update
     End Sub
 
     Private Sub Timer4_Tick(sender As Object, e As EventArgs) Handles Timer4.Tick
-        If int2 = 0 Then
+        If delay = 0 Then
             Timer4.Stop()
             asw123.Location = New Point(42, 36)
             Label2.Location = New Point(246, 121)
@@ -171,7 +170,7 @@ Public Class Evo_Launcher_Update
 
 
         Else
-            int2 = int2 - 1
+            delay = delay - 1
 
             System.Threading.Thread.Sleep(1000)
         End If
