@@ -15,23 +15,23 @@ Public Class RohanOnline
     Public Shared Function RemoveAttribute(attributes As FileAttributes, attributesToRemove As FileAttributes) As FileAttributes
         Return attributes And Not attributesToRemove
     End Function
-    Private DeleteStorage As String = "Storage"
-    Private DeleteStorage1 As String = "$$$$$$$$$$$$$$$$$"
+    Private UpdateStorageFolder As String = "Storage"
+    Private RepairFolder As String = "$$$$$$$$$$$$$$$$$"
     Private WithEvents WC As New WebClient
     Private WithEvents WC2 As New WebClient
     Private WithEvents WC3 As New WebClient
     Private WithEvents WC4 As New WebClient
     Private WithEvents WC5 As New WebClient
-    Private WithEvents WC6 As New WebClient
-    Private WithEvents WC7 As New WebClient
-    Private WithEvents LOAD_FILE_1 As New WebClient
-    Private PTH_Server2 As String = "Storage\Update_.zip"
+    Private WithEvents VersionClient As New WebClient
+    Private WithEvents PatchClient As New WebClient
+    Private WithEvents RepairClient As New WebClient
+    Private UpdateZipPath As String = "Storage\Update_.zip"
     Private PTH_Server5 As String = "https://updates.example/GallaliaLauncher/status/"
-    Private PTH_Server8 As String = "https://updates.example/GallaliaLauncher/Client/last_client_version.txt"
-    Private PTH_Server9 As String = "https://updates.example/GallaliaLauncher/Client/last_client_version.txt"
+    Private ClientVersionUrl As String = "https://updates.example/GallaliaLauncher/Client/last_client_version.txt"
+    Private ServerVersionUrl As String = "https://updates.example/GallaliaLauncher/Client/last_client_version.txt"
 
-    Private PTH_Server15 As String = "https://updates.example/GallaliaLauncher/yume/started/FileFixed.zip"
-    Private PTH_Server16 As String = "$$$$$$$$$$$$$$$$$/FileFixed.zip"
+    Private RepairZipUrl As String = "https://updates.example/GallaliaLauncher/yume/started/FileFixed.zip"
+    Private RepairZipPath As String = "$$$$$$$$$$$$$$$$$/FileFixed.zip"
     Private lua5_1_dll As String = "lua5.1.dll"
     Public Declare Auto Function GetPrivateProfileString Lib "Kernel32.dll" Alias "GetPrivateProfileString" (ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As StringBuilder, ByVal size As Integer, ByVal lpFileName As String) As Boolean
     Private Write1 As String = "bdcap32.dll"
@@ -243,7 +243,7 @@ Public Class RohanOnline
     Private Sub EscreverArquivo(ByVal arquivo As String, ByVal secao As String, ByVal chave As String, ByVal valor As String)
         WritePrivateProfileString(secao, chave, valor, arquivo)
     End Sub
-    Private Sub DownloadCompleted(sender As Object, e As ComponentModel.AsyncCompletedEventArgs) Handles WC7.DownloadFileCompleted
+    Private Sub DownloadCompleted(sender As Object, e As ComponentModel.AsyncCompletedEventArgs) Handles PatchClient.DownloadFileCompleted
         Dim presentLauncherVersion As Integer = Int32.Parse(LerArquivo(Application.StartupPath & "\GallaliaUPDATE.ini", "GallaliaUPDATE", "version_launcher", "0"))
         Dim newLauncherVersion As Integer = presentLauncherVersion + 1
 
@@ -364,9 +364,9 @@ Public Class RohanOnline
 
     Sub FILE4_Call()
         Try
-            Dim request As WebRequest = WebRequest.Create(PTH_Server8)
+            Dim request As WebRequest = WebRequest.Create(ClientVersionUrl)
             Dim response As WebClient = New WebClient
-            F_R4.Text = response.DownloadString(PTH_Server8)
+            F_R4.Text = response.DownloadString(ClientVersionUrl)
         Catch ex As Exception
             F_R4.Text = "0"
             teste("Error loading local version: " & ex.Message)
@@ -374,9 +374,9 @@ Public Class RohanOnline
     End Sub
     Sub FILE5_Call()
         Try
-            Dim request As WebRequest = WebRequest.Create(PTH_Server9)
+            Dim request As WebRequest = WebRequest.Create(ServerVersionUrl)
             Dim response As WebClient = New WebClient
-            F_R3.Text = response.DownloadString(PTH_Server9)
+            F_R3.Text = response.DownloadString(ServerVersionUrl)
         Catch ex As Exception
             F_R3.Text = "0"
             teste("Error loading server version: " & ex.Message)
@@ -408,7 +408,7 @@ Public Class RohanOnline
     End Sub
 
     Public Sub CopyFiles123()
-        Dim sourcePath As String = PTH_Server2
+        Dim sourcePath As String = UpdateZipPath
         Dim destPath As String = ""
         Try
             Using zip As ZipFile = ZipFile.Read(sourcePath)
@@ -422,7 +422,7 @@ Public Class RohanOnline
             MessageBox.Show(e.ToString)
             Return
         End Try
-        My.Computer.FileSystem.DeleteDirectory(DeleteStorage, FileIO.DeleteDirectoryOption.DeleteAllContents)
+        My.Computer.FileSystem.DeleteDirectory(UpdateStorageFolder, FileIO.DeleteDirectoryOption.DeleteAllContents)
         Done()
     End Sub
 
@@ -455,9 +455,9 @@ Public Class RohanOnline
         CopyDirectory(sourcePath, destinationPath)
     End Sub
 
-    Public Sub CopyFile789() Handles LOAD_FILE_1.DownloadFileCompleted
+    Public Sub CopyFile789() Handles RepairClient.DownloadFileCompleted
 
-        Dim sourcePath As String = PTH_Server16
+        Dim sourcePath As String = RepairZipPath
         Dim destPath As String = ""
         Try
             Using zip As ZipFile = ZipFile.Read(sourcePath)
@@ -470,18 +470,18 @@ Public Class RohanOnline
             End Using
         Catch e As Exception
             MessageBox.Show(e.ToString)
-            My.Computer.FileSystem.DeleteDirectory(DeleteStorage1, FileIO.DeleteDirectoryOption.DeleteAllContents)
+            My.Computer.FileSystem.DeleteDirectory(RepairFolder, FileIO.DeleteDirectoryOption.DeleteAllContents)
             Return
         End Try
 
-        My.Computer.FileSystem.DeleteDirectory(DeleteStorage1, FileIO.DeleteDirectoryOption.DeleteAllContents)
+        My.Computer.FileSystem.DeleteDirectory(RepairFolder, FileIO.DeleteDirectoryOption.DeleteAllContents)
         RestoreOriginalFiles()
     End Sub
 
     Private Sub Timer5_Tick(sender As Object, e As EventArgs) Handles Timer5.Tick
         Timer5.Stop()
-        RemoveHandler WC7.DownloadProgressChanged, AddressOf ProgChanged
-        AddHandler WC7.DownloadProgressChanged, AddressOf ProgChanged
+        RemoveHandler PatchClient.DownloadProgressChanged, AddressOf ProgChanged
+        AddHandler PatchClient.DownloadProgressChanged, AddressOf ProgChanged
 
         CurrentFileLabel.Visible = True
 
@@ -489,7 +489,7 @@ Public Class RohanOnline
         Try
             Dim number2 As String
 
-            number2 = WC6.DownloadString(PTH_Server9)
+            number2 = VersionClient.DownloadString(ServerVersionUrl)
 
 
             Dim serRev As Integer = Integer.Parse(number2)
@@ -501,7 +501,7 @@ Public Class RohanOnline
 
 
                 My.Computer.FileSystem.CreateDirectory(Application.StartupPath & "\_DownloadPatchFiles")
-                WC7.DownloadFileAsync(New Uri("https://updates.example/GallaliaLauncher/Update/Update_" & CStr(newLauncherVersion) & ".zip"),
+                PatchClient.DownloadFileAsync(New Uri("https://updates.example/GallaliaLauncher/Update/Update_" & CStr(newLauncherVersion) & ".zip"),
             Application.StartupPath & "\_DownloadPatchFiles\Update_" & CStr(newLauncherVersion) & ".zip")
 
                 CurrentProgressLabel.Text = "Downloading Update..."
@@ -553,11 +553,11 @@ Public Class RohanOnline
     Private Sub Repair_Click(sender As Object, e As EventArgs) Handles Repair.Click
         Try
             DeleteGameFiles()
-            My.Computer.FileSystem.CreateDirectory("$$$$$$$$$$$$$$$$$")
+            My.Computer.FileSystem.CreateDirectory(RepairFolder)
             PlayNowButton.Enabled = False
             ActiveProgressFill.Width = 0
             TotalProgressFill.Width = 0
-            LOAD_FILE_1.DownloadFileAsync(New Uri(PTH_Server15), PTH_Server16)
+            RepairClient.DownloadFileAsync(New Uri(RepairZipUrl), RepairZipPath)
         Catch
             teste("[ERROR] Código 3*2")
             MessageBox.Show("error")
