@@ -108,7 +108,7 @@ Public Class RohanOnline
         F_R2.Text = verLauncher
 
         Me.Icon = Icons1
-        FILE2_Call()
+        CheckLauncherVersion()
         Trial()
 
         If System.IO.File.Exists(currentVersionPath) Then
@@ -169,20 +169,20 @@ Public Class RohanOnline
         Return hashValue
     End Function
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        teste("=== Form1_Load START ===")
+    Private Sub RohanOnline_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        teste("=== RohanOnline_Load START ===")
         PlayNowButton.Visible = False
         UpdateButton.Visible = False
         CurrentProgressLabel.Text = "Checking for updates..."
 
 
-        FILE4_Call()
-        FILE5_Call()
+        LoadClientVersion()
+        LoadServerVersion()
 
         Trial_Call()
 
-        teste("FILE4_Call result (F_R4.Text): " & F_R4.Text)
-        teste("FILE5_Call result (F_R3.Text): " & F_R3.Text)
+        teste("LoadClientVersion result (F_R4.Text): " & F_R4.Text)
+        teste("LoadServerVersion result (F_R3.Text): " & F_R3.Text)
 
         Timer20.Interval = 100
 
@@ -215,7 +215,7 @@ Public Class RohanOnline
             teste("Error loading background: " & ex.Message)
         End Try
 
-        teste("=== Form1_Load END ===")
+        teste("=== RohanOnline_Load END ===")
 
     End Sub
 
@@ -337,7 +337,7 @@ Public Class RohanOnline
         str = File.ReadAllText("GallaliaUPDATE.ini")
         MsgBox("Success :)", vbInformation)
         EscreverArquivo(Application.StartupPath & "\GallaliaUPDATE.ini", "GallaliaUPDATE", "version_launcher", F_R3.Text.Trim())
-        FILE2_Call()
+        CheckLauncherVersion()
     End Sub
     Sub Trial_Call()
         Try
@@ -349,7 +349,7 @@ Public Class RohanOnline
             teste("Error loading server status: " & ex.Message)
         End Try
     End Sub
-    Sub FILE2_Call()
+    Sub CheckLauncherVersion()
         Try
             Dim response As WebClient = New WebClient
             If response.DownloadString("https://launcher-host.example/GameLauncher/Version/Launcher").Trim() <> Reflection.Assembly.GetExecutingAssembly().GetName().Version.ToString() Then
@@ -362,7 +362,7 @@ Public Class RohanOnline
     Sub FILE3_Call()
     End Sub
 
-    Sub FILE4_Call()
+    Sub LoadClientVersion()
         Try
             Dim request As WebRequest = WebRequest.Create(ClientVersionUrl)
             Dim response As WebClient = New WebClient
@@ -372,7 +372,7 @@ Public Class RohanOnline
             teste("Error loading local version: " & ex.Message)
         End Try
     End Sub
-    Sub FILE5_Call()
+    Sub LoadServerVersion()
         Try
             Dim request As WebRequest = WebRequest.Create(ServerVersionUrl)
             Dim response As WebClient = New WebClient
@@ -407,7 +407,7 @@ Public Class RohanOnline
 
     End Sub
 
-    Public Sub CopyFiles123()
+    Public Sub ExtractUpdateZip()
         Dim sourcePath As String = UpdateZipPath
         Dim destPath As String = ""
         Try
@@ -449,13 +449,13 @@ Public Class RohanOnline
         End Try
     End Sub
 
-    Public Sub CopyFiles456()
+    Public Sub CopyToStorage()
         Dim sourcePath As String = ""
         Dim destinationPath As String = "Storage\astaga_.zip\s"
         CopyDirectory(sourcePath, destinationPath)
     End Sub
 
-    Public Sub CopyFile789() Handles RepairClient.DownloadFileCompleted
+    Public Sub ExtractRepairZip() Handles RepairClient.DownloadFileCompleted
 
         Dim sourcePath As String = RepairZipPath
         Dim destPath As String = ""
