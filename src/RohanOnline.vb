@@ -34,24 +34,23 @@ Public Class RohanOnline
     Private RepairZipPath As String = "$$$$$$$$$$$$$$$$$/FileFixed.zip"
     Private lua5_1_dll As String = "lua5.1.dll"
     Public Declare Auto Function GetPrivateProfileString Lib "Kernel32.dll" Alias "GetPrivateProfileString" (ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As StringBuilder, ByVal size As Integer, ByVal lpFileName As String) As Boolean
-    Private Write1 As String = "bdcap32.dll"
-    Private Write2 As String = "BugTrap.dll"
-    Private Write3 As String = "CrashTrace.dll"
-    Private Write4 As String = "Crypto.dll"
-    Private Write5 As String = "D3DX9_38.dll"
-    Private Write6 As String = "dbghelp.dll"
-    Private Write7 As String = "fmodex.dll"
-    Private Write8 As String = "i3BaseDx.dll"
-    Private Write9 As String = "i3BaseDx_Cli.dll"
-    Private Write10 As String = "i3BaseDx_orig.dll"
-    Private Write11 As String = "i3FrameworkDx.dll"
-    Private Write12 As String = "i3FrameworkDx_orig.dll"
-    Private Write13 As String = "NxCooking.2.8.1.dll"
-    Private Write14 As String = "PhysXCore.2.8.1.dll"
-    Private Write15 As String = "PhysXLoader.2.8.1.dll"
-    Private Write16 As String = "zlib.dll"
-    Private Write17 As String = "zlib1.dll"
-    Private Write21 As String = "lua5.1.dll"
+    Private bdcap32_dll As String = "bdcap32.dll"
+    Private BugTrap_dll As String = "BugTrap.dll"
+    Private CrashTrace_dll As String = "CrashTrace.dll"
+    Private Crypto_dll As String = "Crypto.dll"
+    Private D3DX9_38_dll As String = "D3DX9_38.dll"
+    Private dbghelp_dll As String = "dbghelp.dll"
+    Private fmodex_dll As String = "fmodex.dll"
+    Private i3BaseDx_dll As String = "i3BaseDx.dll"
+    Private i3BaseDx_Cli_dll As String = "i3BaseDx_Cli.dll"
+    Private i3BaseDx_orig_dll As String = "i3BaseDx_orig.dll"
+    Private i3FrameworkDx_dll As String = "i3FrameworkDx.dll"
+    Private i3FrameworkDx_orig_dll As String = "i3FrameworkDx_orig.dll"
+    Private NxCooking_2_8_1_dll As String = "NxCooking.2.8.1.dll"
+    Private PhysXCore_2_8_1_dll As String = "PhysXCore.2.8.1.dll"
+    Private PhysXLoader_2_8_1_dll As String = "PhysXLoader.2.8.1.dll"
+    Private zlib_dll As String = "zlib.dll"
+    Private zlib1_dll As String = "zlib1.dll"
 
     Public Class LauncherConfig
 
@@ -564,24 +563,24 @@ Public Class RohanOnline
         End Try
     End Sub
     Sub RestoreOriginalFiles()
-        File.Move("FileFixed/" & Write1, Write1)
-        File.Move("FileFixed/" & Write2, Write2)
-        File.Move("FileFixed/" & Write3, Write3)
-        File.Move("FileFixed/" & Write4, Write4)
-        File.Move("FileFixed/" & Write5, Write5)
-        File.Move("FileFixed/" & Write6, Write6)
-        File.Move("FileFixed/" & Write7, Write7)
-        File.Move("FileFixed/" & Write8, Write8)
-        File.Move("FileFixed/" & Write9, Write9)
-        File.Move("FileFixed/" & Write10, Write10)
-        File.Move("FileFixed/" & Write11, Write11)
-        File.Move("FileFixed/" & Write12, Write12)
-        File.Move("FileFixed/" & Write13, Write13)
-        File.Move("FileFixed/" & Write14, Write14)
-        File.Move("FileFixed/" & Write15, Write15)
-        File.Move("FileFixed/" & Write16, Write16)
-        File.Move("FileFixed/" & Write17, Write17)
-        File.Move("FileFixed/" & Write21, Write21)
+        File.Move("FileFixed/" & bdcap32_dll, bdcap32_dll)
+        File.Move("FileFixed/" & BugTrap_dll, BugTrap_dll)
+        File.Move("FileFixed/" & CrashTrace_dll, CrashTrace_dll)
+        File.Move("FileFixed/" & Crypto_dll, Crypto_dll)
+        File.Move("FileFixed/" & D3DX9_38_dll, D3DX9_38_dll)
+        File.Move("FileFixed/" & dbghelp_dll, dbghelp_dll)
+        File.Move("FileFixed/" & fmodex_dll, fmodex_dll)
+        File.Move("FileFixed/" & i3BaseDx_dll, i3BaseDx_dll)
+        File.Move("FileFixed/" & i3BaseDx_Cli_dll, i3BaseDx_Cli_dll)
+        File.Move("FileFixed/" & i3BaseDx_orig_dll, i3BaseDx_orig_dll)
+        File.Move("FileFixed/" & i3FrameworkDx_dll, i3FrameworkDx_dll)
+        File.Move("FileFixed/" & i3FrameworkDx_orig_dll, i3FrameworkDx_orig_dll)
+        File.Move("FileFixed/" & NxCooking_2_8_1_dll, NxCooking_2_8_1_dll)
+        File.Move("FileFixed/" & PhysXCore_2_8_1_dll, PhysXCore_2_8_1_dll)
+        File.Move("FileFixed/" & PhysXLoader_2_8_1_dll, PhysXLoader_2_8_1_dll)
+        File.Move("FileFixed/" & zlib_dll, zlib_dll)
+        File.Move("FileFixed/" & zlib1_dll, zlib1_dll)
+        File.Move("FileFixed/" & lua5_1_dll, lua5_1_dll)
 
         File.Move("FileFixed/i3GfxDx.dll", "i3GfxDx.dll")
         File.Move("FileFixed/i3GfxDx_orig.dll", "i3GfxDx_orig.dll")
@@ -613,24 +612,24 @@ Public Class RohanOnline
         Done()
     End Sub
     Sub DeleteGameFiles()
-        File.Delete(Write1)
-        File.Delete(Write2)
-        File.Delete(Write3)
-        File.Delete(Write4)
-        File.Delete(Write5)
-        File.Delete(Write6)
-        File.Delete(Write7)
-        File.Delete(Write8)
-        File.Delete(Write9)
-        File.Delete(Write10)
-        File.Delete(Write11)
-        File.Delete(Write12)
-        File.Delete(Write13)
-        File.Delete(Write14)
-        File.Delete(Write15)
-        File.Delete(Write16)
-        File.Delete(Write17)
-        File.Delete(Write21)
+        File.Delete(bdcap32_dll)
+        File.Delete(BugTrap_dll)
+        File.Delete(CrashTrace_dll)
+        File.Delete(Crypto_dll)
+        File.Delete(D3DX9_38_dll)
+        File.Delete(dbghelp_dll)
+        File.Delete(fmodex_dll)
+        File.Delete(i3BaseDx_dll)
+        File.Delete(i3BaseDx_Cli_dll)
+        File.Delete(i3BaseDx_orig_dll)
+        File.Delete(i3FrameworkDx_dll)
+        File.Delete(i3FrameworkDx_orig_dll)
+        File.Delete(NxCooking_2_8_1_dll)
+        File.Delete(PhysXCore_2_8_1_dll)
+        File.Delete(PhysXLoader_2_8_1_dll)
+        File.Delete(zlib_dll)
+        File.Delete(zlib1_dll)
+        File.Delete(lua5_1_dll)
 
         File.Delete("i3GfxDx.dll")
         File.Delete("i3GfxDx_orig.dll")
