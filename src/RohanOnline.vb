@@ -328,11 +328,9 @@ Public Class RohanOnline
     End Sub
     Public Sub Done()
         Dim str As String
-        Dim myForm As New RohanOnline
 
         Repair.Enabled = True
         PlayNowButton.Enabled = True
-        myForm.Refresh()
         str = File.ReadAllText("GallaliaUPDATE.ini")
         MsgBox("Success :)", vbInformation)
         EscreverArquivo(Application.StartupPath & "\GallaliaUPDATE.ini", "GallaliaUPDATE", "version_launcher", F_R3.Text.Trim())
@@ -350,8 +348,7 @@ Public Class RohanOnline
     End Sub
     Sub CheckLauncherVersion()
         Try
-            Dim response As WebClient = New WebClient
-            If response.DownloadString("https://launcher-host.example/GameLauncher/Version/Launcher").Trim() <> Reflection.Assembly.GetExecutingAssembly().GetName().Version.ToString() Then
+            If New WebClient().DownloadString("https://launcher-host.example/GameLauncher/Version/Launcher").Trim() <> Reflection.Assembly.GetExecutingAssembly().GetName().Version.ToString() Then
                 Evo_Launcher_Update.Show()
             End If
         Catch ex As Exception
@@ -363,9 +360,7 @@ Public Class RohanOnline
 
     Sub LoadClientVersion()
         Try
-            Dim request As WebRequest = WebRequest.Create(ClientVersionUrl)
-            Dim response As WebClient = New WebClient
-            F_R4.Text = response.DownloadString(ClientVersionUrl)
+            F_R4.Text = New WebClient().DownloadString(ClientVersionUrl)
         Catch ex As Exception
             F_R4.Text = "0"
             teste("Error loading local version: " & ex.Message)
@@ -373,9 +368,7 @@ Public Class RohanOnline
     End Sub
     Sub LoadServerVersion()
         Try
-            Dim request As WebRequest = WebRequest.Create(ServerVersionUrl)
-            Dim response As WebClient = New WebClient
-            F_R3.Text = response.DownloadString(ServerVersionUrl)
+            F_R3.Text = New WebClient().DownloadString(ServerVersionUrl)
         Catch ex As Exception
             F_R3.Text = "0"
             teste("Error loading server version: " & ex.Message)
@@ -525,10 +518,8 @@ Public Class RohanOnline
 
     Private Sub Timer7_Tick(sender As Object, e As EventArgs) Handles Timer7.Tick
         Dim number As Integer
-        Dim number2 As Integer
 
         number = Int32.Parse(LerArquivo(Application.StartupPath & "\GallaliaUPDATE.ini", "GallaliaUPDATE", "version_launcher", "0"))
-        number2 = number + 1
         F_R2.Text = number
     End Sub
     Private Sub teste(texto As String)
@@ -540,8 +531,7 @@ Public Class RohanOnline
         sw.Close()
     End Sub
     Private Sub Config_Click(sender As Object, e As EventArgs) Handles Config.Click
-        Dim ept = System.IO.File.Exists("PBConfig.exe")
-        If ept Then
+        If System.IO.File.Exists("PBConfig.exe") Then
             Process.Start("PBConfig.exe")
         Else
             teste("[ERROR] Gallalia-Client Is File Not Found")
