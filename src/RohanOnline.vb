@@ -28,7 +28,6 @@ Public Class RohanOnline
     Private UpdateZipPath As String = "Storage\Update_.zip"
     Private PTH_Server5 As String = "https://updates.example/GallaliaLauncher/status/"
     Private ClientVersionUrl As String = "https://updates.example/GallaliaLauncher/Client/last_client_version.txt"
-    Private ServerVersionUrl As String = "https://updates.example/GallaliaLauncher/Client/last_client_version.txt"
 
     Private RepairZipUrl As String = "https://updates.example/GallaliaLauncher/yume/started/FileFixed.zip"
     Private RepairZipPath As String = "$$$$$$$$$$$$$$$$$/FileFixed.zip"
@@ -368,7 +367,7 @@ Public Class RohanOnline
     End Sub
     Sub LoadServerVersion()
         Try
-            F_R3.Text = New WebClient().DownloadString(ServerVersionUrl)
+            F_R3.Text = New WebClient().DownloadString(ClientVersionUrl)
         Catch ex As Exception
             F_R3.Text = "0"
             teste("Error loading server version: " & ex.Message)
@@ -481,7 +480,7 @@ Public Class RohanOnline
         Try
             Dim number2 As String
 
-            number2 = VersionClient.DownloadString(ServerVersionUrl)
+            number2 = VersionClient.DownloadString(ClientVersionUrl)
 
 
             Dim serRev As Integer = Integer.Parse(number2)
